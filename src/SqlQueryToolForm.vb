@@ -12,6 +12,7 @@ Public Class SqlQueryToolForm
         InitializeComponent()
 
         'Add any initialization after the InitializeComponent() call
+        Directory.CreateDirectory(m_favoritesPath)
 
     End Sub
 
