@@ -305,7 +305,9 @@ Public Class SqlQueryToolForm
             expiredCheck = 32 \ failureCount
         Catch ex As DivideByZeroException
             ' Load runs before the form is first shown, so it is made visible here to sit behind
-            ' the modal trial dialog.
+            ' the modal trial dialog; Mono maps the window only when Visible changes, so it is
+            ' hidden first.
+            Me.Visible = False
             Me.Visible = True
             Dim tForm As New TrialForm
             tForm.ShowDialog(Me)
