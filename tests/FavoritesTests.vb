@@ -17,7 +17,8 @@ Public Class FavoritesTests
     <Fact>
     Public Sub FavoritesMenuListsEachFavoriteOnceAndOpensIt()
         Dim form = NewForm()
-        File.WriteAllText(FieldOf(form, "m_favoritesPath") & "listed.sql", "SELECT 'listed'")
+        Dim favorite = FieldOf(form, "m_favoritesPath") & "listed.sql"
+        File.WriteAllText(favorite, "SELECT 'listed'")
         form.txtQuery.Text = "SELECT 'unsaved'"
 
         CallMember(form.miFavorites, "OnPopup", EventArgs.Empty)
@@ -28,6 +29,9 @@ Public Class FavoritesTests
         listed.PerformClick()
         Assert.Equal("SELECT 'listed'", form.txtQuery.Text)
         Assert.Single(answers.Answered)
+        form.txtQuery.Text = "SELECT 'saved'"
+        form.miFileSave.PerformClick()
+        Assert.Equal("SELECT 'saved'", File.ReadAllText(favorite))
     End Sub
 
 End Class
