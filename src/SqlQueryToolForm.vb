@@ -491,10 +491,17 @@ Public Class SqlQueryToolForm
 
             For cellIndex As Integer = 0 To rowItemArray.Length - 1
                 ' A null cell writes nothing between commas; other values are quoted with inner
-                ' quotes doubled, so He said "hi" becomes "He said ""hi""".
+                ' quotes doubled, so He said "hi" becomes "He said ""hi""". Binary values are
+                ' written as 0x and hex digits.
                 If Not IsDBNull(row(cellIndex)) Then
                     Dim cellValue As String
-                    cellValue = CType(row(cellIndex), String)
+                    If TypeOf row(cellIndex) Is Byte() Then
+                        cellValue = "0x" + BitConverter.ToString(CType(row(cellIndex), Byte())).Replace("-", "")
+                    ElseIf TypeOf row(cellIndex) Is IConvertible Then
+                        cellValue = CType(row(cellIndex), String)
+                    Else
+                        cellValue = row(cellIndex).ToString()
+                    End If
                     cellValue = Replace(cellValue, """", """""")
                     csvOutput += """" + cellValue + """"
                 End If

@@ -78,6 +78,12 @@ Public Class DatabaseTests
         form.miFileExport.PerformClick()
 
         Assert.Equal("""He said """"hi"""""",,""3""" & vbNewLine & """x"",""y"",""4""" & vbNewLine, File.ReadAllText(csv))
+
+        execute(form, "SELECT CAST('6ccd780c-baba-1026-9564-5b8c656024db' AS UUID) AS id, 0x4142 AS bytes")
+        File.Delete(csv)
+        answers = New DialogAnswers("Save")
+        form.miFileExport.PerformClick()
+        Assert.Equal("""6ccd780c-baba-1026-9564-5b8c656024db"",""0x4142""" & vbNewLine, File.ReadAllText(csv))
     End Sub
 
     <Fact>
