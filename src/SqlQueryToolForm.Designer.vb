@@ -19,7 +19,7 @@ Partial Class SqlQueryToolForm
     Friend WithEvents tbbOpen As System.Windows.Forms.ToolBarButton
     Friend WithEvents tbbSave As System.Windows.Forms.ToolBarButton
     Friend WithEvents tbbExecute As System.Windows.Forms.ToolBarButton
-    Friend WithEvents MenuItem20 As System.Windows.Forms.MenuItem
+    Friend WithEvents miFavoritesSeparator1 As System.Windows.Forms.MenuItem
     Friend WithEvents tbbSeparator1 As System.Windows.Forms.ToolBarButton
     Friend WithEvents tbbSeparator2 As System.Windows.Forms.ToolBarButton
     Friend WithEvents miFile As System.Windows.Forms.MenuItem
@@ -84,7 +84,7 @@ Partial Class SqlQueryToolForm
         Me.miQueryExecute = New System.Windows.Forms.MenuItem()
         Me.miFavorites = New System.Windows.Forms.MenuItem()
         Me.miFavoritesAddToFavorites = New System.Windows.Forms.MenuItem()
-        Me.MenuItem20 = New System.Windows.Forms.MenuItem()
+        Me.miFavoritesSeparator1 = New System.Windows.Forms.MenuItem()
         Me.miHelp = New System.Windows.Forms.MenuItem()
         Me.miHelpAbout = New System.Windows.Forms.MenuItem()
         Me.tbMenu = New System.Windows.Forms.ToolBar()
@@ -222,7 +222,7 @@ Partial Class SqlQueryToolForm
         'miFavorites
         '
         Me.miFavorites.Index = 3
-        Me.miFavorites.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.miFavoritesAddToFavorites, Me.MenuItem20})
+        Me.miFavorites.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.miFavoritesAddToFavorites, Me.miFavoritesSeparator1})
         Me.miFavorites.Text = "F&avorites"
         '
         'miFavoritesAddToFavorites
@@ -230,10 +230,10 @@ Partial Class SqlQueryToolForm
         Me.miFavoritesAddToFavorites.Index = 0
         Me.miFavoritesAddToFavorites.Text = "&Add to Favorites..."
         '
-        'MenuItem20
+        'miFavoritesSeparator1
         '
-        Me.MenuItem20.Index = 1
-        Me.MenuItem20.Text = "-"
+        Me.miFavoritesSeparator1.Index = 1
+        Me.miFavoritesSeparator1.Text = "-"
         '
         'miHelp
         '
