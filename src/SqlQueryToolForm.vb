@@ -197,7 +197,7 @@ Public Class SqlQueryToolForm
             connection.Open()
 
             dataReader = command.ExecuteReader
-            While Not dataReader.Read = False
+            While dataReader.Read
                 cboDatabase.Items.Add(dataReader.Item("name"))
             End While
 
